@@ -1,7 +1,7 @@
 ' Stand-in for the tenBrultechServer, the program that sends tenBtRealtimeChart its packets.
 ' Arguments: host (default 127.0.0.1) and port (default 3741). Each line read from standard input,
 ' "sequence,firstChannel,watts1,...,wattsN", is sent as one UDP datagram in the packet format.
-Module Program
+Public Module Program
     Sub Main(ByVal args() As String)
         Dim Host As String = If(args.Length > 0, args(0), "127.0.0.1")
         Dim Port As Integer = If(args.Length > 1, CInt(args(1)), 3741)
