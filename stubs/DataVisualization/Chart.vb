@@ -5,20 +5,20 @@
 Namespace System.Windows.Forms.DataVisualization.Charting
 
     Public Enum ChartDashStyle
-        Dot = 5
+        Dot
     End Enum
 
     Public Enum ChartValueType
-        [Double] = 1
-        DateTime = 8
+        [Double]
+        DateTime
     End Enum
 
     Public Enum DateTimeIntervalType
-        Minutes = 6
+        Minutes
     End Enum
 
     Public Enum SeriesChartType
-        FastLine = 6
+        FastLine
     End Enum
 
     Public Class CursorEventArgs
