@@ -232,21 +232,22 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Dim XMin, XMax As Double
             Dim HaveX As Boolean = GetXRange(XMin, XMax)
             For i As Integer = 0 To Series.Count - 1
-                Dim Color As Drawing.Color = LineColors(i Mod LineColors.Length)
-                Dim LegendY As Integer = 10 + i * 16
-                e.Graphics.DrawLine(New Drawing.Pen(Color, 2), Width - LegendWidth, LegendY + 7, Width - LegendWidth + 20, LegendY + 7)
-                e.Graphics.DrawString(If(Series(i).LegendText = "", Series(i).Name, Series(i).LegendText), Font, Drawing.Brushes.Black, Width - LegendWidth + 24, LegendY)
+                Using LinePen As New Drawing.Pen(LineColors(i Mod LineColors.Length), Series(i).BorderWidth)
+                    Dim LegendY As Integer = 10 + i * 16
+                    e.Graphics.DrawLine(LinePen, Width - LegendWidth, LegendY + 7, Width - LegendWidth + 20, LegendY + 7)
+                    e.Graphics.DrawString(If(Series(i).LegendText = "", Series(i).Name, Series(i).LegendText), Font, Drawing.Brushes.Black, Width - LegendWidth + 24, LegendY)
 
-                If HaveX AndAlso Series(i).Points.Count > 1 Then
-                    Dim Line(Series(i).Points.Count - 1) As Drawing.PointF
-                    For p As Integer = 0 To Series(i).Points.Count - 1
-                        Line(p) = New Drawing.PointF(CSng(Plot.Left + (Series(i).Points(p).XValue - XMin) / (XMax - XMin) * Plot.Width),
-                                                     CSng(Plot.Bottom - (Series(i).Points(p).YValues(0) - YMin) / (YMax - YMin) * Plot.Height))
-                    Next
-                    e.Graphics.SetClip(Plot)
-                    e.Graphics.DrawLines(New Drawing.Pen(Color, Series(i).BorderWidth), Line)
-                    e.Graphics.ResetClip()
-                End If
+                    If HaveX AndAlso Series(i).Points.Count > 1 Then
+                        Dim Line(Series(i).Points.Count - 1) As Drawing.PointF
+                        For p As Integer = 0 To Series(i).Points.Count - 1
+                            Line(p) = New Drawing.PointF(CSng(Plot.Left + (Series(i).Points(p).XValue - XMin) / (XMax - XMin) * Plot.Width),
+                                                         CSng(Plot.Bottom - (Series(i).Points(p).YValues(0) - YMin) / (YMax - YMin) * Plot.Height))
+                        Next
+                        e.Graphics.SetClip(Plot)
+                        e.Graphics.DrawLines(LinePen, Line)
+                        e.Graphics.ResetClip()
+                    End If
+                End Using
             Next
         End Sub
 
