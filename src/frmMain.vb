@@ -103,7 +103,7 @@ Public Class frmMain
         Chart1.ChartAreas(0).AxisY.ScrollBar.IsPositionedInside = True
         Chart1.ChartAreas(0).AxisY.ScrollBar.Size = 12.0
         Chart1.ChartAreas(0).AxisY.ScaleView.MinSize = 1.0
-        Chart1.ChartAreas(0).AxisY.ScaleView.MinSizeType = DataVisualization.Charting.DateTimeIntervalType.Minutes
+        Chart1.ChartAreas(0).AxisY.ScaleView.MinSizeType = DataVisualization.Charting.DateTimeIntervalType.Number
         Chart1.ChartAreas(0).AxisY.ScaleView.Zoomable = True
         Chart1.ChartAreas(0).AxisY.Title = "Watts"
         Chart1.ChartAreas(0).AxisY.TitleFont = New System.Drawing.Font("Arial", 14, Drawing.FontStyle.Bold)

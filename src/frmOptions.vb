@@ -27,9 +27,9 @@ Public Class frmOptions
    
     Private Sub btnSavePort_Click(sender As Object, e As EventArgs) Handles btnSavePort.Click
         Try
-            ' Text that is not a whole number, or is too large for an Integer, falls to the catch
-            ' and resets the port to 3741.
-            My.Settings.UdpPort = CInt(txtUdpPort.Text)
+            ' Text that is not a whole number from 0 to 65535, the range of a port, falls to the
+            ' catch and resets the port to 3741.
+            My.Settings.UdpPort = CUShort(txtUdpPort.Text)
             My.Settings.Save()
         Catch ex As Exception
             My.Settings.UdpPort = 3741

@@ -15,6 +15,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 
     Public Enum DateTimeIntervalType
         Minutes
+        Number
     End Enum
 
     Public Enum SeriesChartType
