@@ -183,7 +183,6 @@ Public Class frmMain
 
     Private Sub ProcessPacket(ByVal s As String)
         Dim SampleDate As String
-        Dim MinutesInterval As Double = 0.001
 
         tenDebug("Packet:" & s)
 
