@@ -188,7 +188,7 @@ Public Class frmMain
 
         Dim FirstChannel As Integer
         Dim LastChannel As Integer
-        Dim Fields() As String = s.Split(CType(",", Char()))
+        Dim Fields() As String = s.Split(","c)
         If Fields.Length < 5 OrElse
            Not Integer.TryParse(Fields(3), FirstChannel) OrElse
            Not Integer.TryParse(Fields(4), LastChannel) OrElse
